@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="ResultEditLog.aspx.vb" Inherits="LabResult_ResultEditLog" MaintainScrollPositionOnPostBack="true" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="ResultEditLog.aspx.vb" Inherits="LabResult_ResultEditLog" MaintainScrollPositionOnPostBack="true" %>
 
 <%@ Register Assembly="AjaxControlToolkit" Namespace="AjaxControlToolkit" TagPrefix="asp" %>
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
@@ -96,30 +96,30 @@
                                 </td>
                                 <td style="text-align: left;">
                                     <%#Convert.ToString(Container.DataItem("BM_NO"), System.Globalization.CultureInfo.CurrentCulture)%>
-                                    <input type="hidden" id="hidBMNO" runat="server" value="<%#Convert.ToString(Container.DataItem("BM_NO"), System.Globalization.CultureInfo.CurrentCulture)%>" />
-                                    <input type="hidden" id="hidBMCcnt" runat="server" value="<%#Convert.ToString(Container.DataItem("BMC_CNT"), System.Globalization.CultureInfo.CurrentCulture)%>" />
-                                    <input type="hidden" id="hidBMCslno" runat="server" value="<%#Convert.ToString(Container.DataItem("BMC_SLNO"), System.Globalization.CultureInfo.CurrentCulture)%>" />
-                                    <input type="hidden" id="hidPDCODE" runat="server" value="<%#Convert.ToString(Container.DataItem("PD_CODE"), System.Globalization.CultureInfo.CurrentCulture)%>" />
-                                    <input type="hidden" id="hidSubPDCODE" runat="server" value="<%#Convert.ToString(Container.DataItem("TSC_PDCODESUB"), System.Globalization.CultureInfo.CurrentCulture)%>" />
+                                    <input type="hidden" id="hidBMNO" runat="server" value='<%#Convert.ToString(Container.DataItem("BM_NO"), System.Globalization.CultureInfo.CurrentCulture)%>' />
+                                    <input type="hidden" id="hidBMCcnt" runat="server" value='<%#Convert.ToString(Container.DataItem("BMC_CNT"), System.Globalization.CultureInfo.CurrentCulture)%>' />
+                                    <input type="hidden" id="hidBMCslno" runat="server" value='<%#Convert.ToString(Container.DataItem("BMC_SLNO"), System.Globalization.CultureInfo.CurrentCulture)%>' />
+                                    <input type="hidden" id="hidPDCODE" runat="server" value='<%#Convert.ToString(Container.DataItem("PD_CODE"), System.Globalization.CultureInfo.CurrentCulture)%>' />
+                                    <input type="hidden" id="hidSubPDCODE" runat="server" value='<%#Convert.ToString(Container.DataItem("TSC_PDCODESUB"), System.Globalization.CultureInfo.CurrentCulture)%>' />
                                 </td>
                                 <td style="text-align: left;">
                                     <%#Convert.ToString(Container.DataItem("pt_no"), System.Globalization.CultureInfo.CurrentCulture)%>
-                                    <input type="hidden" id="hidPtNo" runat="server" value="<%#Convert.ToString(Container.DataItem("pt_no"), System.Globalization.CultureInfo.CurrentCulture)%>" />
+                                    <input type="hidden" id="hidPtNo" runat="server" value='<%#Convert.ToString(Container.DataItem("pt_no"), System.Globalization.CultureInfo.CurrentCulture)%>' />
                                 </td>
                                 <td style="text-align: left;" title="<%#Convert.ToString(Container.DataItem("ptc_name"), System.Globalization.CultureInfo.CurrentCulture)%>">
                                     <%#IIf(Container.DataItem("ptc_name").ToString().Trim().Length > 20, Left(Container.DataItem("ptc_name").ToString().Trim(), 20).Trim() & "...", Container.DataItem("ptc_name"))%>
-                                    <input type="hidden" id="hidPtName" runat="server" value="<%#Convert.ToString(Container.DataItem("ptc_name"), System.Globalization.CultureInfo.CurrentCulture)%>" />
+                                    <input type="hidden" id="hidPtName" runat="server" value='<%#Convert.ToString(Container.DataItem("ptc_name"), System.Globalization.CultureInfo.CurrentCulture)%>' />
                                 </td>
                                 <td style="text-align: left; white-space: initial;" title="<%#Convert.ToString(Container.DataItem("Test"), System.Globalization.CultureInfo.CurrentCulture)%>">
                                     <%#IIf(Container.DataItem("Test").ToString().Trim().Length > 20, Left(Container.DataItem("Test").ToString().Trim(), 20).Trim() & "...", Container.DataItem("Test"))%>
                                 </td>
                                 <td style="text-align: left;">
                                     <%#Convert.ToString(Container.DataItem("USC_NAME"), System.Globalization.CultureInfo.CurrentCulture)%>
-                                    <input type="hidden" id="hidUser" runat="server" value="<%#Convert.ToString(Container.DataItem("TSC_EDUSCODE"), System.Globalization.CultureInfo.CurrentCulture)%>" />
+                                    <input type="hidden" id="hidUser" runat="server" value='<%#Convert.ToString(Container.DataItem("TSC_EDUSCODE"), System.Globalization.CultureInfo.CurrentCulture)%>' />
                                 </td>
                                 <td style="text-align: center;">
                                     <%#Convert.ToString(Container.DataItem("nos"), System.Globalization.CultureInfo.CurrentCulture)%>
-                                    <input type="hidden" id="hidCNT" runat="server" value="<%#Convert.ToString(Container.DataItem("nos"), System.Globalization.CultureInfo.CurrentCulture)%>" />
+                                    <input type="hidden" id="hidCNT" runat="server" value='<%#Convert.ToString(Container.DataItem("nos"), System.Globalization.CultureInfo.CurrentCulture)%>' />
                                 </td>
                             </tr>
                         </ItemTemplate>
@@ -141,47 +141,47 @@
                                 </td>
                                 <td style="text-align: left; width: 5%">
                                     <%#Convert.ToString(Container.DataItem("BM_NO"), System.Globalization.CultureInfo.CurrentCulture)%>
-                                    <input type="hidden" id="hidBMNO" runat="server" value="<%#Convert.ToString(Container.DataItem("BM_NO"), System.Globalization.CultureInfo.CurrentCulture)%>" />
-                                    <input type="hidden" id="hidBMCcnt" runat="server" value="<%#Convert.ToString(Container.DataItem("BMC_CNT"), System.Globalization.CultureInfo.CurrentCulture)%>" />
-                                    <input type="hidden" id="hidBMCslno" runat="server" value="<%#Convert.ToString(Container.DataItem("BMC_SLNO"), System.Globalization.CultureInfo.CurrentCulture)%>" />
-                                    <input type="hidden" id="hidPDCODE" runat="server" value="<%#Convert.ToString(Container.DataItem("PD_CODE"), System.Globalization.CultureInfo.CurrentCulture)%>" />
-                                    <input type="hidden" id="hidSubPDCODE" runat="server" value="<%#Convert.ToString(Container.DataItem("TSC_PDCODESUB"), System.Globalization.CultureInfo.CurrentCulture)%>" />
-                                    <input type="hidden" id="hidResultType" runat="server" value="<%#Convert.ToString(Container.DataItem("PDC_TESTREPTYPE"), System.Globalization.CultureInfo.CurrentCulture)%>" />
+                                    <input type="hidden" id="hidBMNO" runat="server" value='<%#Convert.ToString(Container.DataItem("BM_NO"), System.Globalization.CultureInfo.CurrentCulture)%>' />
+                                    <input type="hidden" id="hidBMCcnt" runat="server" value='<%#Convert.ToString(Container.DataItem("BMC_CNT"), System.Globalization.CultureInfo.CurrentCulture)%>' />
+                                    <input type="hidden" id="hidBMCslno" runat="server" value='<%#Convert.ToString(Container.DataItem("BMC_SLNO"), System.Globalization.CultureInfo.CurrentCulture)%>' />
+                                    <input type="hidden" id="hidPDCODE" runat="server" value='<%#Convert.ToString(Container.DataItem("PD_CODE"), System.Globalization.CultureInfo.CurrentCulture)%>' />
+                                    <input type="hidden" id="hidSubPDCODE" runat="server" value='<%#Convert.ToString(Container.DataItem("TSC_PDCODESUB"), System.Globalization.CultureInfo.CurrentCulture)%>' />
+                                    <input type="hidden" id="hidResultType" runat="server" value='<%#Convert.ToString(Container.DataItem("PDC_TESTREPTYPE"), System.Globalization.CultureInfo.CurrentCulture)%>' />
                                 </td>
                                 <td style="text-align: left; width: 7%">
                                     <%#Convert.ToString(Container.DataItem("pt_no"), System.Globalization.CultureInfo.CurrentCulture)%>
-                                    <input type="hidden" id="hidPtNo" runat="server" value="<%#Convert.ToString(Container.DataItem("pt_no"), System.Globalization.CultureInfo.CurrentCulture)%>" />
+                                    <input type="hidden" id="hidPtNo" runat="server" value='<%#Convert.ToString(Container.DataItem("pt_no"), System.Globalization.CultureInfo.CurrentCulture)%>' />
                                 </td>
                                 <td style="text-align: left; width: 15%" title="<%#Convert.ToString(Container.DataItem("ptc_name"), System.Globalization.CultureInfo.CurrentCulture)%>">
                                     <%#IIf(Container.DataItem("ptc_name").ToString().Trim().Length > 20, Left(Container.DataItem("ptc_name").ToString().Trim(), 20).Trim() & "...", Container.DataItem("ptc_name"))%>
-                                    <input type="hidden" id="hidPtName" runat="server" value="<%#Convert.ToString(Container.DataItem("ptc_name"), System.Globalization.CultureInfo.CurrentCulture)%>" />
+                                    <input type="hidden" id="hidPtName" runat="server" value='<%#Convert.ToString(Container.DataItem("ptc_name"), System.Globalization.CultureInfo.CurrentCulture)%>' />
                                 </td>
                                 <td style="text-align: left; white-space: initial; width: 20%" title="<%#Convert.ToString(Container.DataItem("Test"), System.Globalization.CultureInfo.CurrentCulture)%>">
                                     <%#IIf(Container.DataItem("Test").ToString().Trim().Length > 20, Left(Container.DataItem("Test").ToString().Trim(), 20).Trim() & "...", Container.DataItem("Test"))%>
                                 </td>
                                 <td style="text-align: left; width: 12%">
                                     <%#DateNullCheck(Container.DataItem("TSD_EDDATE"))%>
-                                    <input type="hidden" id="hidEDdate" runat="server" value="<%#DateNullCheck(Container.DataItem("TSD_EDDATE"))%>" />
+                                    <input type="hidden" id="hidEDdate" runat="server" value='<%#DateNullCheck(Container.DataItem("TSD_EDDATE"))%>' />
                                 </td>
                                 <td style="text-align: center; width: 6%">
                                     <%#Convert.ToString(If(IsDBNull(Container.DataItem("TSC_RESULT")), Container.DataItem("TSN_RESULT"), Container.DataItem("TSC_RESULT")), System.Globalization.CultureInfo.CurrentCulture)%>
-                                    <input type="hidden" id="hidResult" runat="server" value="<%#Convert.ToString(If(IsDBNull(Container.DataItem("TSC_RESULT")), Container.DataItem("TSN_RESULT"), Container.DataItem("TSC_RESULT")), System.Globalization.CultureInfo.CurrentCulture)%>" />
+                                    <input type="hidden" id="hidResult" runat="server" value='<%#Convert.ToString(If(IsDBNull(Container.DataItem("TSC_RESULT")), Container.DataItem("TSN_RESULT"), Container.DataItem("TSC_RESULT")), System.Globalization.CultureInfo.CurrentCulture)%>' />
                                 </td>
                                 <td style="text-align: left; width: 9%">
                                     <%#Convert.ToString(Container.DataItem("TSC_NORMAL"), System.Globalization.CultureInfo.CurrentCulture)%>
-                                    <input type="hidden" id="hidNormalResult" runat="server" value="<%#Convert.ToString(Container.DataItem("TSC_NORMAL"), System.Globalization.CultureInfo.CurrentCulture)%>" />
+                                    <input type="hidden" id="hidNormalResult" runat="server" value='<%#Convert.ToString(Container.DataItem("TSC_NORMAL"), System.Globalization.CultureInfo.CurrentCulture)%>' />
                                 </td>
                                 <td style="text-align: left;">
                                     <%#Convert.ToString(Container.DataItem("USC_NAME"), System.Globalization.CultureInfo.CurrentCulture)%>
-                                    <input type="hidden" id="hidUser" runat="server" value="<%#Convert.ToString(Container.DataItem("TSC_EDUSCODE"), System.Globalization.CultureInfo.CurrentCulture)%>" />
+                                    <input type="hidden" id="hidUser" runat="server" value='<%#Convert.ToString(Container.DataItem("TSC_EDUSCODE"), System.Globalization.CultureInfo.CurrentCulture)%>' />
                                 </td>
                                 <td style="text-align: left; width: 7%">
                                     <%#Convert.ToString(Container.DataItem("ActionDetl"), System.Globalization.CultureInfo.CurrentCulture)%>
-                                    <input type="hidden" id="hidAction" runat="server" value="<%#Convert.ToString(Container.DataItem("TSC_ACTION"), System.Globalization.CultureInfo.CurrentCulture)%>" />
+                                    <input type="hidden" id="hidAction" runat="server" value='<%#Convert.ToString(Container.DataItem("TSC_ACTION"), System.Globalization.CultureInfo.CurrentCulture)%>' />
                                 </td>
                                 <td style="text-align: left; width: 7%">
                                     <%#Convert.ToString(Container.DataItem("TSC_REASON"), System.Globalization.CultureInfo.CurrentCulture)%>
-                                    <input type="hidden" id="hidReason" runat="server" value="<%#Convert.ToString(Container.DataItem("TSC_REASON"), System.Globalization.CultureInfo.CurrentCulture)%>" />
+                                    <input type="hidden" id="hidReason" runat="server" value='<%#Convert.ToString(Container.DataItem("TSC_REASON"), System.Globalization.CultureInfo.CurrentCulture)%>' />
                                 </td>
                             </tr>
                         </ItemTemplate>
