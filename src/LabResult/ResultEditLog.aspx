@@ -25,6 +25,51 @@
         }
     </style>
     <link href="../CSS/jquery-DT-pagination.css" rel="stylesheet" type="text/css" />
+    <link href="../node_modules/jquery-ui/dist/themes/cupertino/jquery-ui.min.css" rel="stylesheet" type="text/css" />
+    <link href="../node_modules/jquery-datetimepicker/build/jquery.datetimepicker.min.css" rel="stylesheet" type="text/css" />
+    <link href="../node_modules/datatables.net-dt/css/jquery.dataTables.min.css" rel="stylesheet" type="text/css" />
+    <script type="text/javascript" src="../node_modules/jquery/dist/jquery.min.js"></script>
+    <script type="text/javascript" src="../node_modules/jquery-ui/dist/jquery-ui.min.js"></script>
+    <script type="text/javascript" src="../node_modules/jquery-datetimepicker/build/jquery.datetimepicker.full.min.js"></script>
+    <script type="text/javascript" src="../node_modules/datatables.net/js/jquery.dataTables.min.js"></script>
+    <script type="text/javascript">
+        function FrDate() { $('#txtFromDate').datetimepicker({ timepicker: false, format: 'd/m/Y', validateOnBlur: false }); }
+        function ToDate() { $('#txtToDate').datetimepicker({ timepicker: false, format: 'd/m/Y', validateOnBlur: false }); }
+        function SetDatatable() { $('#tblResults').DataTable({ order: [] }); }
+        function SetDetailtable() { $('#tblDetl').DataTable({ order: [] }); }
+        function ShowError(title, message) { $('<div/>').text(message).dialog({ title: title, modal: true }); }
+        // A repeater item's ids carry a prefix, so the row's inputs are found by the end of their name.
+        function FillDetail(tr) {
+            $('#hidselectedBMCSlno').val($(tr).find('input[name$=hidBMCslno]').val());
+            $('#hidSelectedPDcodeSub').val($(tr).find('input[name$=hidSubPDCODE]').val());
+            $('#BTNtriggerDetail').click();
+        }
+        function LoadDetailView(tr) {
+            $('#hidCurHrw').val($(tr).find('input[name$=hidSLno]').val());
+            UpdateCurRowColor();
+        }
+        function DetailRows() { return $($('#tblDetl').DataTable().rows().nodes()); }
+        function UpdateLastRowColor() { DetailRows().removeClass('active').last().addClass('active'); }
+        function UpdateCurRowColor() {
+            DetailRows().removeClass('selected').filter(function () {
+                return $(this).find('input[name$=hidSLno]').val() === $('#hidCurHrw').val();
+            }).addClass('selected');
+        }
+        // The user dictionary: picking a user fills hidUserName and hidUserCode; clearing the box clears them.
+        $(document).on('focus', '.clsDictList', function () {
+            $(this).autocomplete({
+                source: 'UserList.ashx', select: function (e, ui) {
+                    $('#hidUserName').val(ui.item.value);
+                    $('#hidUserCode').val(ui.item.code);
+                }
+            });
+        }).on('input', '.clsDictList', function () {
+            if ($.trim(this.value) === '') { $('#hidUserName, #hidUserCode').val(''); }
+        }).on('click', '#btnClose', function () {
+            window.close();
+            return false;
+        });
+    </script>
 </head>
 <body>
     <form id="form1" runat="server">
@@ -40,7 +85,15 @@
             <ContentTemplate>
                 <input type="hidden" id="hidHideResultRight" runat="server" />
                 <input type="hidden" id="hdnCancelReasonParam" runat="server" />
-                <input id="txtFromDate" type="text" runat="server" />
+                <div>
+                    <table>
+                        <tbody>
+                            <tr>
+                                <td>
+                                From
+                                </td>
+                                <td>
+                                    <input id="txtFromDate" type="text" runat="server" />
                                 </td>
                                 <td >
                                 To
@@ -58,6 +111,9 @@
                                     <button id="btnSearch" accesskey="R" type="submit" class="NewButton" title="Search results" style=" width: 100px;height:25px;
                                     margin-bottom:2px;" runat="server">
                                         Search[Alt + R]</button>
+                                </td>
+                                <td>
+                                Bill #
                                 </td>
                                 <td>
                                     <input id="txtBillNum" type="text" maxlength="10" runat="server" />
@@ -87,6 +143,19 @@
                 <div style="width: 100%;" id="divResultGrid">
                     <asp:Repeater ID="rptResults" runat="server">
                         <HeaderTemplate>
+                            <table id="tblResults" class="display">
+                                <thead>
+                                    <tr>
+                                        <th>Sl</th>
+                                        <th>Bill #</th>
+                                        <th>Patient ID</th>
+                                        <th>Patient Name</th>
+                                        <th>Test</th>
+                                        <th>User</th>
+                                        <th>Nos</th>
+                                    </tr>
+                                </thead>
+                                <tbody>
                         </HeaderTemplate>
                         <ItemTemplate>
                             <tr onclick="FillDetail(this);">
@@ -132,6 +201,23 @@
                 <div style="width: 100%;" id="divProList">
                     <asp:Repeater ID="rptDetl" runat="server">
                         <HeaderTemplate>
+                            <table id="tblDetl" class="display">
+                                <thead>
+                                    <tr>
+                                        <th>Sl</th>
+                                        <th>Bill #</th>
+                                        <th>Patient ID</th>
+                                        <th>Patient Name</th>
+                                        <th>Test</th>
+                                        <th>Edit Date</th>
+                                        <th>Result</th>
+                                        <th>Normal Value</th>
+                                        <th>User</th>
+                                        <th>Action</th>
+                                        <th>Reason</th>
+                                    </tr>
+                                </thead>
+                                <tbody>
                         </HeaderTemplate>
                         <ItemTemplate>
                             <tr onclick="LoadDetailView(this);">

@@ -107,6 +107,9 @@ Public Class LabResult_ResultEditLog
             End If
 
 
+            ' A sub-test picked before this search is dropped, so the details are those of the new
+            ' selection's whole bill line, as on the first load.
+            hidSelectedPDcodeSub.Value = ""
             ' This runs after the list is bound so the details follow the new selection, or are
             ' cleared.
             triggerDetails()
