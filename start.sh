@@ -17,12 +17,14 @@ fi
 
 # Stop what an earlier start left running.
 [ -f "$run/pids" ] && kill $(cat "$run/pids") 2>/dev/null && sleep 2
-rm -rf "$run" && mkdir -p "$run/pg" "$run/nginx" && chown postgres "$run/pg"
+# The database lives where the postgres user can reach it, whatever folder holds the project.
+pg=/tmp/resulteditlog-pg
+rm -rf "$run" "$pg" && mkdir -p "$run/nginx" "$pg" && chown postgres "$pg"
 
 pgbin=$(ls -d /usr/lib/postgresql/*/bin | tail -n 1)
-su postgres -c "$pgbin/initdb -D '$run/pg' -U postgres --auth-local=trust --auth-host=scram-sha-256" >/dev/null
-su postgres -c "$pgbin/pg_ctl -D '$run/pg' -l '$run/pg/log' -o \"-p $pgport -k '$run/pg' -c listen_addresses=127.0.0.1\" -w start" >/dev/null
-psql="psql -q -v ON_ERROR_STOP=1 -h $run/pg -p $pgport -U postgres"
+su postgres -c "$pgbin/initdb -D '$pg' -U postgres --auth-local=trust --auth-host=scram-sha-256" >/dev/null
+su postgres -c "$pgbin/pg_ctl -D '$pg' -l '$pg/log' -o \"-p $pgport -k '$pg' -c listen_addresses=127.0.0.1\" -w start" >/dev/null
+psql="psql -q -v ON_ERROR_STOP=1 -h $pg -p $pgport -U postgres"
 $psql -c "CREATE ROLE lab LOGIN PASSWORD 'lab'" -c "CREATE DATABASE lab OWNER lab"
 $psql -d lab -U lab -f "$root/src/App_Data/schema.sql" -f "$root/src/App_Data/data.sql"
 
@@ -31,6 +33,7 @@ PATH="$root/src/bin/roslyn:$PATH" nohup fastcgi-mono-server4 --applications=/:"$
 echo $! >"$run/pids"
 cat >"$run/nginx/nginx.conf" <<CONF
 daemon off;
+user root;
 pid $run/nginx/nginx.pid;
 error_log $run/nginx/error.log;
 events {}
@@ -52,7 +55,7 @@ http {
 }
 CONF
 nohup nginx -c "$run/nginx/nginx.conf" -p "$run/nginx" >"$run/nginx/out.log" 2>&1 &
-echo $! $(head -n 1 "$run/pg/postmaster.pid") >>"$run/pids"
+echo $! $(head -n 1 "$pg/postmaster.pid") >>"$run/pids"
 
 url=http://127.0.0.1:$port/LabResult/ResultEditLog.aspx
 for i in $(seq 60); do curl -s -o /dev/null "$url" && break; sleep 1; done
