@@ -5,6 +5,10 @@ Namespace Cylaza.Mediware.CAS.Domain
     ''' Lab parameters and the log of edited test results.
     ''' </summary>
     Public Class LabResultBLL
+        ''' <summary>The edits with their bill line, bill, patient, sub-test and user.</summary>
+        Private Const ResultLogJoins As String = "FROM result_log l JOIN bill_detail d ON d.bmc_slno = l.bmc_slno JOIN bill b ON b.bm_no = d.bm_no " &
+            "JOIN patient p ON p.pt_no = b.pt_no JOIN test t ON t.pd_code = l.tsc_pdcodesub JOIN users u ON u.usc_code = l.tsc_eduscode "
+
         ''' <summary>
         ''' How many days back the lab screens start their date range for the hospital; 0 when nothing is set.
         ''' </summary>
@@ -30,8 +34,7 @@ Namespace Cylaza.Mediware.CAS.Domain
         Public Function GetTestResultLogCountWise(ByVal fromDate As Date, ByVal toDate As Date, ByVal billNo As String, ByVal patientNo As String, ByVal pdCodeSub As String, ByVal serviceNo As String) As DataTable
             Return GetDataTable("SELECT b.bm_no, d.bmc_cnt, d.bmc_slno, d.pd_code, l.tsc_pdcodesub, p.pt_no, p.ptc_name, t.pdc_name AS test, " &
                 "COUNT(*) AS nos, l.tsc_eduscode, u.usc_name " &
-                "FROM result_log l JOIN bill_detail d ON d.bmc_slno = l.bmc_slno JOIN bill b ON b.bm_no = d.bm_no " &
-                "JOIN patient p ON p.pt_no = b.pt_no JOIN test t ON t.pd_code = l.tsc_pdcodesub JOIN users u ON u.usc_code = l.tsc_eduscode " &
+                ResultLogJoins &
                 "WHERE l.tsd_eddate >= @p0 AND l.tsd_eddate < @p1 AND (@p2 = '' OR b.bm_no = @p2) AND (@p3 = '' OR p.pt_no = @p3) " &
                 "AND (@p4 = '' OR l.tsc_pdcodesub = @p4) AND (@p5 = '' OR d.bmc_serviceno = @p5) " &
                 "GROUP BY b.bm_no, d.bmc_cnt, d.bmc_slno, d.pd_code, l.tsc_pdcodesub, p.pt_no, p.ptc_name, t.pdc_name, l.tsc_eduscode, u.usc_name " &
@@ -46,8 +49,7 @@ Namespace Cylaza.Mediware.CAS.Domain
         Public Function GetTestResultLogIntermediateDetl(ByVal fromDate As Date, ByVal toDate As Date, ByVal bmcSlno As String, ByVal pdCodeSub As String) As DataTable
             Return GetDataTable("SELECT b.bm_no, d.bmc_cnt, d.bmc_slno, d.pd_code, l.tsc_pdcodesub, p.pt_no, p.ptc_name, t.pdc_name AS test, " &
                 "t.pdc_testreptype, l.tsc_eduscode, u.usc_name, l.tsd_eddate, l.tsn_result, l.tsc_result, l.tsc_normal, l.tsc_action, a.actiondetl, l.tsc_reason " &
-                "FROM result_log l JOIN bill_detail d ON d.bmc_slno = l.bmc_slno JOIN bill b ON b.bm_no = d.bm_no " &
-                "JOIN patient p ON p.pt_no = b.pt_no JOIN test t ON t.pd_code = l.tsc_pdcodesub JOIN users u ON u.usc_code = l.tsc_eduscode " &
+                ResultLogJoins &
                 "LEFT JOIN result_action a ON a.tsc_action = l.tsc_action " &
                 "WHERE l.tsd_eddate >= @p0 AND l.tsd_eddate < @p1 AND d.bmc_slno = @p2 AND (@p3 = '' OR l.tsc_pdcodesub = @p3) " &
                 "ORDER BY l.tsd_eddate, l.tsd_slno",
