@@ -38,7 +38,7 @@
         function SetDatatable() { $('#tblResults').DataTable({ order: [] }); }
         function SetDetailtable() { $('#tblDetl').DataTable({ order: [] }); }
         function ShowError(title, message) { $('<div/>').text(message).dialog({ title: title, modal: true }); }
-        // A repeater item's ids carry a prefix, so the row's inputs are found by the end of their name.
+        // A repeater item's ids carry a prefix (and under Mono a suffix), so the row's inputs are found by the end of their name.
         function FillDetail(tr) {
             $('#hidselectedBMCSlno').val($(tr).find('input[name$=hidBMCslno]').val());
             $('#hidSelectedPDcodeSub').val($(tr).find('input[name$=hidSubPDCODE]').val());
