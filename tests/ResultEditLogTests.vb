@@ -86,6 +86,8 @@ Public Class ResultEditLogTests
         Assert.Equal({"U02", "U02"}, b.Column("rptResults", "hidUser"))
         b.Search("txtUser", "ravi kumar", "hidUserName", "", "hidUserCode", "")
         Assert.Equal(4, b.Column("rptResults", "hidUser").Length)
+        b.Search("txtFromDate", Day(0), "txtToDate", Day(0), "txtUser", "ravi kumar", "hidUserName", "RAVI KUMAR", "hidUserCode", "U02")
+        Assert.Empty(b.Column("rptResults", "hidUser"))
     End Sub
 
     <Fact>

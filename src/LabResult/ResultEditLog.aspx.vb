@@ -86,9 +86,11 @@ Public Class LabResult_ResultEditLog
                 ' The user filter needs both the typed name and a value in hidUserCode. Names are
                 ' compared in upper case, and quotes are doubled to keep the Select expression
                 ' valid. The count is checked first because CopyToDataTable throws on no rows, so
-                ' when nothing matches the unfiltered result stays.
+                ' when nothing matches an empty table with the same columns is kept.
                 If dtResult.Select("USC_NAME='" & Replace(UCase(Trim(txtUser.Value)), "'", "''") & "'").Count > 0 Then
                     dtResult = dtResult.Select("USC_NAME='" & Replace(UCase(Trim(txtUser.Value)), "'", "''") & "'").CopyToDataTable
+                Else
+                    dtResult = dtResult.Clone()
                 End If
             End If
 
