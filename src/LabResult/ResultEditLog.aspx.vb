@@ -5,7 +5,6 @@ Public Class LabResult_ResultEditLog
     Implements System.Web.SessionState.IRequiresSessionState
 
     Dim objGenFun As New GenFunction
-    Dim decimalCount As Decimal
     Dim frmDT As Date = Nothing
     ''' <summary>
     ''' Dates left blank keep the Date default (Nothing) and are passed to the query as is.
@@ -45,8 +44,6 @@ Public Class LabResult_ResultEditLog
             Dim dtResult As New DataTable
             Dim billNum As String = ""
             Dim PtNum As String = ""
-            billNum = ""
-            Dim pdcodesub As String = ""
             Dim serviceno As String = ""
             If Len(Trim(txtFromDate.Value)) > 0 Then
                 If Not objGenFun.ConvertToDate(Trim(txtFromDate.Value), frmDT, "dd/MM/yyyy") Then
