@@ -22,9 +22,9 @@ Public Class LabResult_ResultEditLog
             backDays = backDays * -1
             txtFromDate.Value = objGenFun.GetDateString(DateAdd(DateInterval.Day, backDays, Now.Date), "dd/MM/yyyy")
             txtToDate.Value = objGenFun.GetDateString(Now.Date, "dd/MM/yyyy")
-            hidCurHrw.Value = CStr(0)
+            hidCurHrw.Value = "0"
             btnSearch_ServerClick(Nothing, Nothing)
-            Dim configDTO As Cylaza.Mediware.CAS.Core.LABParameterSettingDTO = New Cylaza.Mediware.CAS.Domain.LabResultBLL().GetLabParameter(CStr(Session("HoCode")), CStr(Session("CounterCode")))
+            Dim configDTO As Cylaza.Mediware.CAS.Core.LABParameterSettingDTO = New LabResultBLL().GetLabParameter(CStr(Session("HoCode")), CStr(Session("CounterCode")))
             If Not IsNothing(configDTO) Then
                 ' Only "N" hides the service-number filter. Any other value shows it, and a
                 ' missing configuration leaves the markup default.
@@ -60,7 +60,7 @@ Public Class LabResult_ResultEditLog
 
             If Len(Trim(txtPatientNum.Value)) > 0 Then
                 ' The converted patient number is written back so the box shows what was searched.
-                Dim patCode As String = New Cylaza.Mediware.CAS.Domain.PatientBLL().PatientNumberConvert(Trim(txtPatientNum.Value))
+                Dim patCode As String = New PatientBLL().PatientNumberConvert(Trim(txtPatientNum.Value))
                 txtPatientNum.Value = patCode
                 PtNum = Trim(txtPatientNum.Value)
             End If
