@@ -1,7 +1,7 @@
 Imports System.Globalization
 
 ''' <summary>
-''' The screen's jobs and the rules they rest on, through the site as start.sh starts it, on the shipped data:
+''' What the screen does and the rules it rests on, through the site as start.sh starts it, on the shipped data:
 ''' bill 000001 (patient 00000101) has edits of HB (SUSAN, 3 and 2 days ago), WBC (RAVI KUMAR, 2 days ago) and GLU
 ''' (RAVI KUMAR, yesterday, service S101); bill 000002 (patient 00000102) an edit of URI today at 23:50 (SUSAN) and
 ''' one 20 days ago. Hospital H1 looks 7 days back and H2 30; counter C2 of H1 hides the service-number filter.
