@@ -58,6 +58,6 @@ nohup nginx -c "$run/nginx/nginx.conf" -p "$run/nginx" >"$run/nginx/out.log" 2>&
 echo $! $(head -n 1 "$pg/postmaster.pid") >>"$run/pids"
 
 url=http://127.0.0.1:$port/LabResult/ResultEditLog.aspx
-for i in $(seq 60); do curl -s -o /dev/null "$url" && break; sleep 1; done
+for i in $(seq 60); do curl -sf -o /dev/null "$url" && break; sleep 1; done
 echo "The page: $url"
 echo "To stop: kill $(echo $(cat "$run/pids"))"
